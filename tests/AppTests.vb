@@ -19,4 +19,12 @@ Public Class AppTests
 3: Pushpin 3 at 34.1472,134.4681
 ", Run())
     End Sub
+
+    <Fact>
+    Public Sub APinOpensOnlyItsCardAndATapOnItClosesIt()
+        Dim rounds = Run("2", "2").Split("Map")
+        Assert.Contains("2: 2番札所=極楽寺" & vbCrLf & "所在地=徳島県鳴門市大麻町檜" & vbLf & "3: [検索]", rounds(2))
+        Assert.Equal(2, rounds(2).Split("番札所").Length)
+        Assert.Equal(rounds(1), rounds(3))
+    End Sub
 End Class
