@@ -27,4 +27,9 @@ Public Class AppTests
         Assert.Equal(2, rounds(2).Split("番札所").Length)
         Assert.Equal(rounds(1), rounds(3))
     End Sub
+
+    <Fact>
+    Public Sub SearchLaunchesBingForTheTemplesName()
+        Assert.Contains("Launch http://www.bing.com/search?q=%E9%87%91%E6%B3%89%E5%AF%BA" & vbLf, Run("3", "4"))
+    End Sub
 End Class
