@@ -25,26 +25,26 @@ Public NotInheritable Class MainPage
 
         Dim Lat As String = String.Empty
         Dim Lng As String = String.Empty
-        Dim findid As String = String.Empty
+        Dim number As String = String.Empty
         For Each Element As XElement In xmldoc.Descendants("札所").Select(Function(a) a)
             zIndexNo += 1
             Lat = Element.Attribute("緯度").Value           'エレメントの中の緯度経度の数値を文字型で取得
             Lng = Element.Attribute("経度").Value
-            findid = Element.Attribute("番号").Value
+            number = Element.Attribute("番号").Value
 
             Dim pin As New Pushpin
             pin.Background = New SolidColorBrush(Colors.Crimson)
-            pin.Text = findid
+            pin.Text = number
             ' Set on every pass, so the map ends centred on the last temple in the file.
             myMap.Center = New Location(Lat, Lng)
-            Dim daialog As New StackPanel
-            Canvas.SetZIndex(daialog, zIndexNo)
-            daialog.Background = New SolidColorBrush(Colors.Pink)
-            daialog.Visibility = Visibility.Collapsed
+            Dim dialog As New StackPanel
+            Canvas.SetZIndex(dialog, zIndexNo)
+            dialog.Background = New SolidColorBrush(Colors.Pink)
+            dialog.Visibility = Visibility.Collapsed
 
             Dim Txt As New TextBlock
             Txt.Padding = New Thickness(5)
-            Txt.Text = findid & "番札所=" & Element.Value & vbCrLf & "所在地=" & Element.Attribute("所在地").Value
+            Txt.Text = number & "番札所=" & Element.Value & vbCrLf & "所在地=" & Element.Attribute("所在地").Value
             Txt.Foreground = New SolidColorBrush(Colors.Navy)
             Txt.FontSize = 20
 
@@ -54,11 +54,11 @@ Public NotInheritable Class MainPage
             ' document order.
             Dim btn As New Button With {.Background = New SolidColorBrush(Colors.Navy), .Content = "検索", .Tag = Index.ToString}
 
-            daialog.Children.Add(Txt)
-            daialog.Children.Add(btn)
+            dialog.Children.Add(Txt)
+            dialog.Children.Add(btn)
 
-            MapLayer.SetPosition(daialog, New Location(Lat, Lng))                                       'set
-            myMap.Children.Add(daialog)
+            MapLayer.SetPosition(dialog, New Location(Lat, Lng))                                       'set
+            myMap.Children.Add(dialog)
 
             MapLayer.SetPosition(pin, New Location(Lat, Lng))
             myMap.Children.Add(pin)
@@ -66,15 +66,15 @@ Public NotInheritable Class MainPage
             ' Incremented after Tag is set, so the first temple gets 0, matching
             ' ElementAtOrDefault.
             Index += 1
-            AddHandler btn.Click, AddressOf MultipleButto
-            ' Each lambda captures this pass's daialog, so a pin opens only its own card;
+            AddHandler btn.Click, AddressOf SearchButton_Click
+            ' Each lambda captures this pass's dialog, so a pin opens only its own card;
             ' tapping the card hides it.
-            AddHandler pin.Tapped, Sub() daialog.Visibility = Visibility.Visible
-            AddHandler daialog.Tapped, Sub() daialog.Visibility = Visibility.Collapsed
+            AddHandler pin.Tapped, Sub() dialog.Visibility = Visibility.Visible
+            AddHandler dialog.Tapped, Sub() dialog.Visibility = Visibility.Collapsed
         Next
     End Sub
 
-    Private Async Sub MultipleButto(mySender As Object, myArgs As RoutedEventArgs)
+    Private Async Sub SearchButton_Click(mySender As Object, myArgs As RoutedEventArgs)
 
         Dim x As Object = DirectCast(mySender, Button).Tag
         Dim index As Integer = CType(x, Integer)
