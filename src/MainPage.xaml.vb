@@ -26,7 +26,7 @@ Public NotInheritable Class MainPage
         Dim Lat As String = String.Empty
         Dim Lng As String = String.Empty
         Dim number As String = String.Empty
-        For Each Element As XElement In xmldoc.Descendants("札所").Select(Function(a) a)
+        For Each Element As XElement In xmldoc.Descendants("札所")
             zIndexNo += 1
             Lat = Element.Attribute("緯度").Value           'エレメントの中の緯度経度の数値を文字型で取得
             Lng = Element.Attribute("経度").Value
@@ -76,12 +76,11 @@ Public NotInheritable Class MainPage
 
     Private Async Sub SearchButton_Click(mySender As Object, myArgs As RoutedEventArgs)
 
-        Dim x As Object = DirectCast(mySender, Button).Tag
-        Dim index As Integer = CType(x, Integer)
+        Dim index As Integer = CType(DirectCast(mySender, Button).Tag, Integer)
         Dim query As String = xmldoc.Descendants("札所").ElementAtOrDefault(index).Value
         ' Escaping keeps the Japanese name, spaces or ampersands from breaking the query
         ' string.
         Dim site As Uri = New Uri("http://www.bing.com/search?q=" & System.Uri.EscapeDataString(query))
-        Dim success As Boolean = Await Windows.System.Launcher.LaunchUriAsync(site)
+        Await Windows.System.Launcher.LaunchUriAsync(site)
     End Sub
 End Class
